@@ -822,7 +822,7 @@ Class MainWindow
         Dim TPoint As Point = New Point
         Dim tempX As Double = 0
         Dim tempY As Double = 0
-        For j As Integer = 0 To p - 1
+        For j As Integer = 0 To p
             tempX = tempX + basis(j) * PP(i - p + j).X
             tempY = tempY + basis(j) * PP(i - p + j).Y
         Next
