@@ -68,7 +68,8 @@ Class MainWindow
 
     Private Sub btnDrawDerivativeOfBezierCurveAtPointT_Click(sender As Object, e As RoutedEventArgs)
 
-        ' Non-numeric text throws here.
+        ' Empty or non-numeric text is silently ignored, like values outside 0..1.
+        If Not IsNumeric(txtBezierDerivativeAtPointT.Text) Then Exit Sub
         Dim tvalue As Double = CDbl(txtBezierDerivativeAtPointT.Text)
         ' Values outside 0..1, and NaN, are silently ignored.
         If Not (tvalue >= 0 And tvalue <= 1) Then Exit Sub
@@ -651,8 +652,9 @@ Class MainWindow
 
             Dim tList As List(Of Double) = New List(Of Double)
 
-            ' With t = 1, 2, 3 this is -0.5. At least two t values are required.
-            tList.Add(-(t(1) - t(0)) / 2)
+            ' Goes before the first value by half the first interval, like the phantom point. With
+            ' t = 1, 2, 3 this is 0.5. At least two t values are required.
+            tList.Add(t(0) - (t(1) - t(0)) / 2)
 
             Dim TCounter1 As Integer = 0
             For Each pps As Point In Points
@@ -740,7 +742,7 @@ Class MainWindow
         dx = ((t(3) - t(2)) * m3Dx + (t(2) - t(1)) * m2Dx) / (t(3) - t(1))
         dy = ((t(3) - t(2)) * m3Dy + (t(2) - t(1)) * m2Dy) / (t(3) - t(1))
 
-        TempPointCollection.Add(New Point(p2.X - (1 / 3) * (t(3) - t(2)) * dx, p2.Y - (1 / 3) * (t(3) - t(2)) * dy))
+        TempPointCollection.Add(New Point(p2.X - (1 / 3) * (t(2) - t(1)) * dx, p2.Y - (1 / 3) * (t(2) - t(1)) * dy))
 
         TempPointCollection.Add(p2)
 
