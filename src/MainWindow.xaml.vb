@@ -36,11 +36,11 @@ Class MainWindow
         MouseDownPointCollection.Add(ps)
 
 
-        Dim pixelaTotal As Double = pointRadius * 2
+        Dim pointDiameter As Double = pointRadius * 2
         Dim controlPoint As Shapes.Ellipse = New Shapes.Ellipse
         controlPoint.Fill = System.Windows.Media.Brushes.Red
-        controlPoint.Width = pixelaTotal
-        controlPoint.Height = pixelaTotal
+        controlPoint.Width = pointDiameter
+        controlPoint.Height = pointDiameter
         ' Offsets by half the size to centre the dot on the click.
         Canvas.SetLeft(controlPoint, ps.X - controlPoint.Height / 2)
         Canvas.SetTop(controlPoint, ps.Y - controlPoint.Width / 2)
@@ -74,12 +74,12 @@ Class MainWindow
         ' Values outside 0..1, and NaN, are silently ignored.
         If Not (tvalue >= 0 And tvalue <= 1) Then Exit Sub
         ' Only the start point of this line is used; the line itself is never added to the canvas.
-        Dim lll As Shapes.Line = GetDerivativeAtPoint(tvalue, MouseDownPointCollection)
+        Dim tangentLine As Shapes.Line = GetDerivativeAtPoint(tvalue, MouseDownPointCollection)
         ' AngleInDegree returns a counterclockwise angle with Y flipped to point up.
         ' RotateTransform turns clockwise on screen, so the sign is reversed. An up-right tangent
         ' gives 45, then a rotation of -45.
-        Dim thetaradian As Double = GetDerivativeAngleAtPoint(tvalue, MouseDownPointCollection) * -1
-        txtDerivativeAngle.Text = thetaradian.ToString
+        Dim thetaDegree As Double = GetDerivativeAngleAtPoint(tvalue, MouseDownPointCollection) * -1
+        txtDerivativeAngle.Text = thetaDegree.ToString
 
         ' Keeps a single arrow. ClearAllLines leaves images in place, and this leaves lines in
         ' place.
@@ -91,7 +91,7 @@ Class MainWindow
 
 
         ' The offset is the vector (10, 10) rotated by the given degrees. At 90 it is (-10, 10).
-        Dim NextPoint As Point = MovePoint(New Point(lll.X1, lll.Y1), 10, thetaradian - 90)
+        Dim NextPoint As Point = MovePoint(New Point(tangentLine.X1, tangentLine.Y1), 10, thetaDegree - 90)
 
         rotateImage.Margin = New Thickness(NextPoint.X, NextPoint.Y, 0, 0)
         rotateImage.Source = bArrowImg
@@ -103,7 +103,7 @@ Class MainWindow
         ''rotate arrow.jpg to align to the tangent line
         Dim activeRotation As RotateTransform
         activeRotation = New RotateTransform
-        activeRotation.Angle = thetaradian
+        activeRotation.Angle = thetaDegree
         ' RenderTransformOrigin is left at its default, so the image turns about its top-left
         ' corner, not its centre.
         rotateImage.RenderTransform = activeRotation
@@ -142,11 +142,11 @@ Class MainWindow
 
     Private Sub btnDrawBesselOverhauserSpline_Click(sender As Object, e As RoutedEventArgs)
         ClearAllLines()
-        Dim WeightArr(ListOfBezierWeights.Count - 1) As Double ''actually for Bessel Overhauser spline, it is not weight, but a value t that relates to the length of the lines
+        Dim tValues(ListOfBezierWeights.Count - 1) As Double ''for Bessel Overhauser spline, a value t that relates to the length of the lines
         For ll As Integer = 0 To ListOfBezierWeights.Count - 1
-            WeightArr(ll) = ListOfBezierWeights(ll).OverhauserWeight
+            tValues(ll) = ListOfBezierWeights(ll).OverhauserWeight
         Next
-        PlotPoints(BesselOverhauserSpline(MouseDownPointCollection, WeightArr, 0.01))
+        PlotPoints(BesselOverhauserSpline(MouseDownPointCollection, tValues, 0.01))
 
     End Sub
 #End Region
@@ -210,7 +210,7 @@ Class MainWindow
 
     Private Sub GenerateSlopes(p As PointCollection, pp As PointCollection)
         For i As Integer = 0 To pp.Count - 1
-            Dim thevalue As Double = pp(i).Y / pp(i).X
+            Dim slope As Double = pp(i).Y / pp(i).X
             Dim slopeLine As Shapes.Line = New Shapes.Line
             slopeLine.Stroke = System.Windows.Media.Brushes.Black
             slopeLine.X1 = p(i).X
@@ -218,7 +218,7 @@ Class MainWindow
             slopeLine.StrokeThickness = 2
             slopeLine.X2 = p(i).X + 10
 
-            slopeLine.Y2 = p(i).Y + (10 * thevalue)
+            slopeLine.Y2 = p(i).Y + (10 * slope)
 
             cnvMain.Children.Add(slopeLine)
         Next
@@ -229,10 +229,10 @@ Class MainWindow
         Dim dyy As Double
         dyy = start.Y - endd.Y
 
-        Dim radianer As Double
-        radianer = Math.Atan2(dyy, dxx)
+        Dim radians As Double
+        radians = Math.Atan2(dyy, dxx)
         Dim degree As Double
-        degree = radianer * 180 / Math.PI
+        degree = radians * 180 / Math.PI
         Return degree
     End Function
     Private Function AngleInRadianer(start As Point, endd As Point) As Double
@@ -241,10 +241,10 @@ Class MainWindow
         Dim dyy As Double
         dyy = start.Y - endd.Y
 
-        Dim radianer As Double
-        radianer = Math.Atan2(dyy, dxx)
+        Dim radians As Double
+        radians = Math.Atan2(dyy, dxx)
         Dim degree As Double
-        degree = radianer * 180 / Math.PI
+        degree = radians * 180 / Math.PI
         Return degree
     End Function
     ''' <summary>
@@ -253,14 +253,14 @@ Class MainWindow
     ''' </summary>
     Private Function MovePoint(StartPoint As Point, Length As Double, Optional theta As Double = 90) As Point
         Dim TempPoint As Point = New Point
-        Dim xwalka As Double
-        Dim ywalka As Double
+        Dim xOffset As Double
+        Dim yOffset As Double
         theta = theta * Math.PI / 180
-        xwalka = ((Math.Cos(theta) * Length) - (Math.Sin(theta) * Length))
-        ywalka = ((Math.Sin(theta) * Length) + (Math.Cos(theta) * Length))
+        xOffset = ((Math.Cos(theta) * Length) - (Math.Sin(theta) * Length))
+        yOffset = ((Math.Sin(theta) * Length) + (Math.Cos(theta) * Length))
 
-        TempPoint.X = xwalka + StartPoint.X
-        TempPoint.Y = ywalka + StartPoint.Y
+        TempPoint.X = xOffset + StartPoint.X
+        TempPoint.Y = yOffset + StartPoint.Y
         Return TempPoint
     End Function
 
@@ -390,7 +390,7 @@ Class MainWindow
             tempY = tempY + tempvalue(j) * p(j).Y
         Next j
         ' A vertical tangent makes tempX 0, so the slope becomes Infinity or NaN.
-        Dim thevalue As Double = tempY / tempX
+        Dim slope As Double = tempY / tempX
 
         Dim TempSlope As Shapes.Line = New Shapes.Line
         TempSlope.Stroke = System.Windows.Media.Brushes.DarkGreen
@@ -400,7 +400,7 @@ Class MainWindow
         ' The segment always runs toward +X, so it keeps the slope but not the direction of
         ' travel.
         TempSlope.X2 = TempPointCollection(0).X + 10
-        TempSlope.Y2 = TempPointCollection(0).Y + (10 * thevalue)
+        TempSlope.Y2 = TempPointCollection(0).Y + (10 * slope)
 
         Dim TempPoint1 As Point = New Point
         Dim TempPoint2 As Point = New Point
@@ -408,7 +408,7 @@ Class MainWindow
         TempPoint1.Y = TempPointCollection(0).Y
 
         TempPoint2.X = TempPointCollection(0).X + 10
-        TempPoint2.Y = TempPointCollection(0).Y + (10 * thevalue)
+        TempPoint2.Y = TempPointCollection(0).Y + (10 * slope)
 
         Return TempSlope
 
@@ -435,7 +435,7 @@ Class MainWindow
             tempX = tempX + tempvalue(j) * p(j).X
             tempY = tempY + tempvalue(j) * p(j).Y
         Next j
-        Dim thevalue As Double = tempY / tempX
+        Dim slope As Double = tempY / tempX
 
         Dim TempPoint1 As Point = New Point
         Dim TempPoint2 As Point = New Point
@@ -444,7 +444,7 @@ Class MainWindow
         TempPoint1.Y = TempPointCollection(0).Y
 
         TempPoint2.X = TempPointCollection(0).X + 10
-        TempPoint2.Y = TempPointCollection(0).Y + (10 * thevalue)
+        TempPoint2.Y = TempPointCollection(0).Y + (10 * slope)
 
 
         Dim theta As Double = AngleInDegree(TempPoint1, TempPoint2)
@@ -926,8 +926,8 @@ Class MainWindow
         ' scan then restarts at 0, because removing one point can make an earlier triple fail the
         ' test.
         While ii < LowerHull.Count - 2
-            Dim thevale As Integer = WhichSide(LowerHull(ii + 1), LowerHull(ii), LowerHull(ii + 2))
-            If thevale = -1 Or thevale = 0 Then
+            Dim side As Integer = WhichSide(LowerHull(ii + 1), LowerHull(ii), LowerHull(ii + 2))
+            If side = -1 Or side = 0 Then
                 LowerHull.RemoveAt(ii + 1)
                 ii = 0
                 valueChecked = True
@@ -942,8 +942,8 @@ Class MainWindow
 
         Dim i As Integer = 0
         While i < UpperHull.Count - 2
-            Dim thevale As Integer = WhichSide(UpperHull(i + 1), UpperHull(i), UpperHull(i + 2))
-            If thevale = -1 Or thevale = 0 Then
+            Dim side As Integer = WhichSide(UpperHull(i + 1), UpperHull(i), UpperHull(i + 2))
+            If side = -1 Or side = 0 Then
                 UpperHull.RemoveAt(i + 1)
                 i = 0
                 valueChecked = True
@@ -980,15 +980,14 @@ Class MainWindow
     ''' so the result is -1. With Y growing downward, a point below a left-to-right line gives -1.
     ''' </summary>
     Private Function WhichSide(PointToBeEvaluated As Point, StartPointOnLine As Point, EndPointOnLine As Point) As Integer
-        Dim ax As Double = PointToBeEvaluated.Y
-        Dim ay As Double = (EndPointOnLine.X - StartPointOnLine.X) * (ax - StartPointOnLine.Y)
-        Dim bx As Double = (EndPointOnLine.Y - StartPointOnLine.Y) * (PointToBeEvaluated.X - StartPointOnLine.X)
-        Dim by As Double
+        Dim firstTerm As Double = (EndPointOnLine.X - StartPointOnLine.X) * (PointToBeEvaluated.Y - StartPointOnLine.Y)
+        Dim secondTerm As Double = (EndPointOnLine.Y - StartPointOnLine.Y) * (PointToBeEvaluated.X - StartPointOnLine.X)
+        Dim crossProduct As Double
 
-        by = ay - bx
+        crossProduct = firstTerm - secondTerm
 
-        If by > 0 Then Return -1
-        If by = 0 Then Return 0
+        If crossProduct > 0 Then Return -1
+        If crossProduct = 0 Then Return 0
         Return 1
 
     End Function
