@@ -21,11 +21,9 @@ Class MainWindow
 
     Private Sub cnvMain_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
         Dim pointRadius As Double = 2.5
-        Dim ps = New Point
+        Dim ps As Point = e.MouseDevice.GetPosition(cnvMain)
         Dim Obj As RationalBezierPoint = New RationalBezierPoint
-        Dim ObjectToBeAdded As RationalBezierPoint = New RationalBezierPoint
 
-        ps = e.MouseDevice.GetPosition(cnvMain)
         ' With every weight equal, the rational curve matches the plain Bézier.
         Obj.Weight = 1
         ' Gives parameters 1, 2, 3, …, the uniform spacing.
@@ -349,11 +347,9 @@ Class MainWindow
     End Function
 
     ''' <summary>
-    ''' Evaluates a single point at the parameter passed in StepSize, 0..1.
+    ''' Evaluates a single point at the parameter t, 0..1.
     ''' </summary>
-    Private Function PointBezierFunction(p As PointCollection, StepSize As Double) As Point
-        Dim TempPointCollection As PointCollection = New PointCollection
-        Dim t As Double = StepSize
+    Private Function PointBezierFunction(p As PointCollection, t As Double) As Point
         Dim tempvalue() As Double = AllBernstein(p.Count, t)
         Dim tempX As Double = 0
         Dim tempY As Double = 0
@@ -362,10 +358,7 @@ Class MainWindow
             tempY = tempY + tempvalue(j) * p(j).Y
         Next j
 
-        Dim TempPoint As Point = New Point
-        TempPoint = New Point(tempX, tempY)
-
-        Return TempPoint
+        Return New Point(tempX, tempY)
     End Function
 
     Private Function GetDerivativeAtPoint(k As Double, p As PointCollection) As Shapes.Line
@@ -401,14 +394,6 @@ Class MainWindow
         ' travel.
         TempSlope.X2 = TempPointCollection(0).X + 10
         TempSlope.Y2 = TempPointCollection(0).Y + (10 * slope)
-
-        Dim TempPoint1 As Point = New Point
-        Dim TempPoint2 As Point = New Point
-        TempPoint1.X = TempPointCollection(0).X
-        TempPoint1.Y = TempPointCollection(0).Y
-
-        TempPoint2.X = TempPointCollection(0).X + 10
-        TempPoint2.Y = TempPointCollection(0).Y + (10 * slope)
 
         Return TempSlope
 
@@ -540,11 +525,7 @@ Class MainWindow
         ConvToBezieControlPoints.Add(New Point(p2.X - ((1 / 3) * xC3), p2.Y - ((1 / 3) * yC3)))
         ConvToBezieControlPoints.Add(p2)
 
-        Dim PointAtCurve As Point = New Point
-        PointAtCurve = PointBezierFunction(ConvToBezieControlPoints, t)
-
-
-        Return PointAtCurve
+        Return PointBezierFunction(ConvToBezieControlPoints, t)
 
     End Function
 
@@ -705,7 +686,6 @@ Class MainWindow
         Dim dx As Double
         Dim dy As Double
         Dim TempPointCollection As PointCollection = New PointCollection
-        Dim p As Point = New Point
 
         If t Is Nothing Then
             ' Default parameters are evenly spaced, giving the uniform case.
@@ -746,9 +726,7 @@ Class MainWindow
 
         TempPointCollection.Add(p2)
 
-        p = PointBezierFunction(TempPointCollection, u)
-
-        Return p
+        Return PointBezierFunction(TempPointCollection, u)
 
     End Function
 #End Region
@@ -821,15 +799,13 @@ Class MainWindow
         Dim i As Integer = FindSpan(n, p, t, U)
         Dim basis() As Double = BasisFuns(i, t, p, U)
 
-        Dim TPoint As Point = New Point
         Dim tempX As Double = 0
         Dim tempY As Double = 0
         For j As Integer = 0 To p
             tempX = tempX + basis(j) * PP(i - p + j).X
             tempY = tempY + basis(j) * PP(i - p + j).Y
         Next
-        TPoint = New Point(tempX, tempY)
-        Return TPoint
+        Return New Point(tempX, tempY)
     End Function
 
     Private Function BSpline(p As PointCollection, Degree As Integer, KnotVector() As Double, StepSize As Double) As PointCollection
@@ -868,15 +844,13 @@ Class MainWindow
     Private Function GetLagrangianAtPointT(p As PointCollection, t As Double) As Point
         Dim n As Integer = p.Count
 
-        Dim TPoint As Point = New Point
         Dim tempX As Double = 0
         Dim tempY As Double = 0
         For j As Integer = 0 To n - 1
             tempX = tempX + LagrangeBasisFunction(n, j, t) * p(j).X
             tempY = tempY + LagrangeBasisFunction(n, j, t) * p(j).Y
         Next
-        TPoint = New Point(tempX, tempY)
-        Return TPoint
+        Return New Point(tempX, tempY)
     End Function
 
     Private Function LargrangianInterpolation(p As PointCollection, Optional StepSize As Double = 0.01) As PointCollection
@@ -895,9 +869,9 @@ Class MainWindow
 #Region "Convex Hull"
 
     Public Function ConvexHull2D(points As PointCollection) As PointCollection
-        Dim ch As PointCollection = New PointCollection
+        Dim ch As PointCollection
         Dim UpperHull As PointCollection = New PointCollection
-        Dim LowerHull As PointCollection = New PointCollection
+        Dim LowerHull As PointCollection
 
         Dim samplepoints As PointCollection = New PointCollection
 
